@@ -129,7 +129,7 @@ namespace BatteryController.Tests
 			string windir = Path.Combine(services, "windows");
 			string handed = Path.Combine(services, "handed");
 			Directory.CreateDirectory(Path.Combine(windir, "System32"));
-			File.WriteAllText(Path.Combine(windir, "System32", "notepad.exe"), "#!/bin/sh\necho \"$*\" > " + handed + "\nsleep 2\n");
+			File.WriteAllText(Path.Combine(windir, "System32", "notepad.exe"), "#!/bin/sh\necho \"$*\" > " + handed + "\n");
 			Process.Start("chmod", "+x " + Path.Combine(windir, "System32", "notepad.exe")).WaitForExit();
 			Environment.SetEnvironmentVariable("windir", windir);
 			File.WriteAllText(log, DateTime.Now.ToString("dd/MM/yyyy") + " started" + Environment.NewLine);
