@@ -85,8 +85,9 @@ namespace BatteryController
                         // Some cultures format the date with spaces, so spaces are turned back
                         // into slashes to match the log text.
                         stDate = stDate.Replace(" ", "/");
-                        // Keystrokes go to whatever window has focus, so Notepad must be activated
-                        // before the Find shortcut and date are sent.
+                        // Keystrokes go to whatever window has focus, so Notepad's window must exist
+                        // and be activated before the Find shortcut and date are sent.
+                        System.Diagnostics.Process.GetProcessById(nIndex).WaitForInputIdle();
                         Interaction.AppActivate(nIndex);
                         My.MyProject.Computer.Keyboard.SendKeys("^f", true);
                         My.MyProject.Computer.Keyboard.SendKeys(stDate, true);
@@ -117,6 +118,9 @@ namespace BatteryController
                 break;
 
                 case MonitorWrapper.MonitorRC.RC_SUCCESS : resultLabel.Text = "Command executed successfully.";
+                break;
+
+                case MonitorWrapper.MonitorRC.RC_SERVICECOMMANDFAIL: resultLabel.Text = "Unable to send command - Command failed.";
                 break;
             }
         }

@@ -21,10 +21,7 @@ namespace BatteryController
             RC_SUCCESS = 0, 
             RC_NOSERVICE = -1, 
             RC_SERVICESTOPPED = -2, 
-            /// <summary>
-            /// Shares -1 with RC_NOSERVICE, so a switch can test only one of the two names.
-            /// </summary>
-            RC_SERVICECOMMANDFAIL = -1 
+            RC_SERVICECOMMANDFAIL = -3 
         }
 
         public enum MonitorCode
@@ -47,29 +44,31 @@ namespace BatteryController
         {
             // return codes from called functions are defined in the 
             // MonitorWrapper class 
-            ServiceController myService = new ServiceController(_strMonitorServiceName, _strMachineName);
-            if (!BatteryController.My.MyProject.Forms.Form1.strInstalled)
+            using (ServiceController myService = new ServiceController(_strMonitorServiceName, _strMachineName))
             {
-                return MonitorRC.RC_NOSERVICE;
-            }
+                if (!BatteryController.My.MyProject.Forms.Form1.strInstalled)
+                {
+                    return MonitorRC.RC_NOSERVICE;
+                }
 
-            // A custom command is sent only to a running service; any other state returns
-            // RC_SERVICESTOPPED.
-            if (myService.Status != ServiceControllerStatus.Running)
-            {
-                return MonitorRC.RC_SERVICESTOPPED;
-            }
-            try
-            {
-                // ExecuteCommand throws when the service rejects the code; that is reported as
-                // RC_NOSERVICE, which has the same value as RC_SERVICECOMMANDFAIL.
-                myService.ExecuteCommand((int)iCode);
-                return MonitorRC.RC_SUCCESS;
-            }
-            catch
-            {
-                MonitorRC mRet = MonitorRC.RC_NOSERVICE;
-                return mRet;
+                // A custom command is sent only to a running service; any other state returns
+                // RC_SERVICESTOPPED.
+                if (myService.Status != ServiceControllerStatus.Running)
+                {
+                    return MonitorRC.RC_SERVICESTOPPED;
+                }
+                try
+                {
+                    // ExecuteCommand throws when the service rejects the code; that is reported as
+                    // RC_SERVICECOMMANDFAIL.
+                    myService.ExecuteCommand((int)iCode);
+                    return MonitorRC.RC_SUCCESS;
+                }
+                catch
+                {
+                    MonitorRC mRet = MonitorRC.RC_SERVICECOMMANDFAIL;
+                    return mRet;
+                }
             }
         }
      }

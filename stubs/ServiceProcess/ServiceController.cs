@@ -14,7 +14,7 @@ namespace System.ServiceProcess
         ContinuePending = 5, PausePending = 6, Paused = 7
     }
 
-    public class ServiceController
+    public class ServiceController : System.ComponentModel.Component
     {
         public ServiceController(string name, string machineName)
         {
