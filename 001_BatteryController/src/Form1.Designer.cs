@@ -6,7 +6,7 @@ namespace BatteryController
 		public Form1() : base()
 		{
 			Load += new System.EventHandler(Form1_Load);
-			strInstalled = false;
+			isInstalled = false;
 			svc = new System.ServiceProcess.ServiceController("UserService", ".");
 			myLocation = BatteryController.My.MyProject.Application.Info.DirectoryPath;
             InitializeComponent();

@@ -9,7 +9,7 @@ namespace BatteryController
 {
 	public partial class Form1
 	{
-		public bool strInstalled;
+		public bool isInstalled;
 		private ServiceController svc;
 		private string myLocation;
 
@@ -81,14 +81,14 @@ namespace BatteryController
 						// entries written in another format will not be found.
 						string stDate = Strings.Format(DateAndTime.Now, "dd/MM/yyyy").ToString().Trim();
 						string strEditor = Environment.ExpandEnvironmentVariables("%windir%\\System32\\notepad.exe ");
-                        int nIndex = Interaction.Shell(strEditor + myLocation + "\\BatteryDebug.Txt", AppWinStyle.NormalFocus, false, -1);
+                        int nProcessId = Interaction.Shell(strEditor + myLocation + "\\BatteryDebug.Txt", AppWinStyle.NormalFocus, false, -1);
                         // Some cultures format the date with spaces, so spaces are turned back
                         // into slashes to match the log text.
                         stDate = stDate.Replace(" ", "/");
                         // Keystrokes go to whatever window has focus, so Notepad's window must exist
                         // and be activated before the Find shortcut and date are sent.
-                        System.Diagnostics.Process.GetProcessById(nIndex).WaitForInputIdle();
-                        Interaction.AppActivate(nIndex);
+                        System.Diagnostics.Process.GetProcessById(nProcessId).WaitForInputIdle();
+                        Interaction.AppActivate(nProcessId);
                         My.MyProject.Computer.Keyboard.SendKeys("^f", true);
                         My.MyProject.Computer.Keyboard.SendKeys(stDate, true);
                         My.MyProject.Computer.Keyboard.SendKeys("{ENTER}", true);
@@ -139,15 +139,15 @@ namespace BatteryController
             }
             this.Icon = global::BatteryController.My.Resources.Resources.Battery_40_e;
             resultLabel.Text = "";
-            // svc is reused as the loop variable; after the loop it holds the matching service, or
+            // svc takes each listed service in turn; after the loop it holds the matching service, or
             // the last one listed if none matched.
             ServiceController[] services = ServiceController.GetServices();
-			foreach (ServiceController tempLoopVar_service in services)
+			foreach (ServiceController service in services)
 			{
-                svc = tempLoopVar_service;
+                svc = service;
                 if (Operators.CompareString(svc.ServiceName, "UserService", false) == 0)
 				{
-					strInstalled = true;
+					isInstalled = true;
 					resultLabel.Text = "Battery Service is " + svc.Status.ToString();
 					if (svc.Status == ServiceControllerStatus.Running)
 					{
@@ -169,7 +169,7 @@ namespace BatteryController
 				RadioButton5.Enabled = false;
 				RadioButton5.Checked = false;
 			}
-            // Tested against svc rather than strInstalled, because svc ends on some other service
+            // Tested against svc rather than isInstalled, because svc ends on some other service
             // when the search found no match.
             if ((Operators.CompareString(svc.ServiceName, "UserService", false) != 0))
             {

@@ -37,7 +37,7 @@ namespace BatteryController
         public MonitorWrapper() { }
 
         /// <summary>
-        /// Installation is taken from the form's strInstalled flag, so this returns RC_NOSERVICE
+        /// Installation is taken from the form's isInstalled flag, so this returns RC_NOSERVICE
         /// until Form1_Load has found the service.
         /// </summary>
         public static object MonitorThis(MonitorCode iCode)
@@ -46,7 +46,7 @@ namespace BatteryController
             // MonitorWrapper class 
             using (ServiceController myService = new ServiceController(_strMonitorServiceName, _strMachineName))
             {
-                if (!BatteryController.My.MyProject.Forms.Form1.strInstalled)
+                if (!BatteryController.My.MyProject.Forms.Form1.isInstalled)
                 {
                     return MonitorRC.RC_NOSERVICE;
                 }
