@@ -1,6 +1,5 @@
 using System;
 using Microsoft.VisualBasic;
-using Microsoft.VisualBasic.CompilerServices;
 using System.Windows.Forms;
 using System.ServiceProcess;
 using System.IO;
@@ -44,11 +43,9 @@ namespace BatteryController
 							RadioButton4.Checked = false;
 						}
 					}
-					catch (Exception ex)
+					catch (Exception)
 					{
-                        ProjectData.SetProjectError(ex);
                         resultLabel.Text = "Unable to start Battery Service";
-                        ProjectData.ClearProjectError();
 					}
 				}
 				else
@@ -79,7 +76,7 @@ namespace BatteryController
 					{
 						// The log is searched by today's date as dd/MM/yyyy, e.g. 05/03/2024;
 						// entries written in another format will not be found.
-						string stDate = Strings.Format(DateAndTime.Now, "dd/MM/yyyy").ToString().Trim();
+						string stDate = Strings.Format(DateAndTime.Now, "dd/MM/yyyy").Trim();
 						string strEditor = Environment.ExpandEnvironmentVariables("%windir%\\System32\\notepad.exe ");
                         int nProcessId = Interaction.Shell(strEditor + myLocation + "\\BatteryDebug.Txt", AppWinStyle.NormalFocus, false, -1);
                         // Some cultures format the date with spaces, so spaces are turned back
@@ -97,9 +94,7 @@ namespace BatteryController
 					}
 					catch (Exception ex)
 					{
-                        ProjectData.SetProjectError(ex);
                         resultLabel.Text = "System Error 050: " + ex.Message;
-                        ProjectData.ClearProjectError();
 					}
 				}
 				else
@@ -109,7 +104,7 @@ namespace BatteryController
 
         private void SendMonitorCommand(MonitorWrapper.MonitorCode cmd)
         {
-            switch((MonitorWrapper.MonitorRC)MonitorWrapper.MonitorThis(cmd))
+            switch(MonitorWrapper.MonitorThis(cmd))
             {
                 case  MonitorWrapper.MonitorRC.RC_NOSERVICE: resultLabel.Text = "Battery Service not found.";
                 break;
@@ -131,10 +126,9 @@ namespace BatteryController
         /// </summary>
         private void Form1_Load(System.Object sender, System.EventArgs e)
 		{
-            MessageBoxIcon MyIcon = MessageBoxIcon.Asterisk;
             if (!My.MyProject.User.IsInRole("administrators"))
             {
-                MessageBox.Show("Only Administrator accounts can use this application.", "Battery Controller", MessageBoxButtons.OK, MyIcon);
+                MessageBox.Show("Only Administrator accounts can use this application.", "Battery Controller", MessageBoxButtons.OK, MessageBoxIcon.Asterisk);
                 this.Close();
             }
             this.Icon = global::BatteryController.My.Resources.Resources.Battery_40_e;
@@ -145,7 +139,7 @@ namespace BatteryController
 			foreach (ServiceController service in services)
 			{
                 svc = service;
-                if (Operators.CompareString(svc.ServiceName, "UserService", false) == 0)
+                if (svc.ServiceName == "UserService")
 				{
 					isInstalled = true;
 					resultLabel.Text = "Battery Service is " + svc.Status.ToString();
@@ -171,7 +165,7 @@ namespace BatteryController
 			}
             // Tested against svc rather than isInstalled, because svc ends on some other service
             // when the search found no match.
-            if ((Operators.CompareString(svc.ServiceName, "UserService", false) != 0))
+            if (svc.ServiceName != "UserService")
             {
                 resultLabel.Text = "Battery Service not installed or Disabled.";
                 RadioButton1.Enabled = false;

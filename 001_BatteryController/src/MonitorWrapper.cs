@@ -1,6 +1,3 @@
-using System.Collections.Generic;
-using System.Linq;
-
 namespace BatteryController
 {
     using System.ServiceProcess;
@@ -40,7 +37,7 @@ namespace BatteryController
         /// Installation is taken from the form's isInstalled flag, so this returns RC_NOSERVICE
         /// until Form1_Load has found the service.
         /// </summary>
-        public static object MonitorThis(MonitorCode iCode)
+        public static MonitorRC MonitorThis(MonitorCode iCode)
         {
             // return codes from called functions are defined in the 
             // MonitorWrapper class 
@@ -66,8 +63,7 @@ namespace BatteryController
                 }
                 catch
                 {
-                    MonitorRC mRet = MonitorRC.RC_SERVICECOMMANDFAIL;
-                    return mRet;
+                    return MonitorRC.RC_SERVICECOMMANDFAIL;
                 }
             }
         }
