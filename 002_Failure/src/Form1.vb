@@ -1,6 +1,5 @@
 Imports System.Runtime.InteropServices
 Imports System.Management
-Imports Microsoft.Win32
 
 Public Class Form1
 End Class
@@ -27,7 +26,7 @@ End Enum
 Module Module1
 
     Private iconType As UInt32 = 48
-    Private timer As UInt32 = 10
+    Private timeout As UInt32 = 10
 
     ''' <summary>
     ''' SetLastError lets GetLastWin32Error read this call's error code.
@@ -70,21 +69,19 @@ Module Module1
         Try
             Dim q As New SelectQuery("Win32_OperatingSystem")
             Dim s As New ManagementObjectSearcher(q)
-            Dim j As Object
-            For Each j In s.Get
-                Dim oj As ManagementObject = CType(j, ManagementObject)
+            For Each oj As ManagementObject In s.Get
                 opName = oj("Caption").ToString
             Next
         Catch ex As Exception
         End Try
 
-        Dim vCmdArgo() As String = Environment.GetCommandLineArgs
+        Dim vCmdArgs() As String = Environment.GetCommandLineArgs
         Dim sServiceName As String = "BATTERY"
-        Dim iCount As String = "0"
+        Dim sCount As String = "0"
         Dim vString As String = ""
-        vString = "Computer: " & GetUserName(WTS_INFO_CLASS.WTSDomainName)
-        vString += "   User: " & GetUserName(WTS_INFO_CLASS.WTSUserName)
-        Dim vFailTime As String = (Format(Now, "dd/MM/yyyy")).ToString + " (" + Now.DayOfWeek.ToString + ")"
+        vString = "Computer: " & GetSessionInformation(WTS_INFO_CLASS.WTSDomainName)
+        vString += "   User: " & GetSessionInformation(WTS_INFO_CLASS.WTSUserName)
+        Dim vFailTime As String = Format(Now, "dd/MM/yyyy") + " (" + Now.DayOfWeek.ToString + ")"
         ' PadLeft(45) right-aligns the names within 45 characters. Longer text is left unpadded.
         Dim vDateAndOpUser As String = vFailTime + vString.PadLeft(45)
 
@@ -93,22 +90,20 @@ Module Module1
         Try
             ' With no service name argument the tool exits before playing the sound or sending a
             ' message.
-            If vCmdArgo.Length < 2 Then Exit Sub
-            sServiceName = vCmdArgo(1)
+            If vCmdArgs.Length < 2 Then Exit Sub
+            sServiceName = vCmdArgs(1)
             sMessage = "The " & sServiceName & " Service has failed."
-            Dim vCountArg As String = vCmdArgo(2)
+            Dim vCountArg As String = vCmdArgs(2)
             ' The third argument is expected as "/fail=N", matched case-insensitively. For example
             ' "/FAIL=3" gives "3". If it is missing or has no "/fail=", the exception is swallowed
             ' and the message carries no count.
-            Dim vCmtArg() As String = Split(vCmdArgo(2).ToLower, "/fail=", , CompareMethod.Binary)
-            iCount = vCmtArg(1)
-            sMessage += ("  Count = " & iCount & " time(s).").Replace("%", "")
+            Dim vCountParts() As String = Split(vCountArg.ToLower, "/fail=", , CompareMethod.Binary)
+            sCount = vCountParts(1)
+            sMessage += ("  Count = " & sCount & " time(s).").Replace("%", "")
         Catch ex As Exception
         End Try
         sMessage += vbCrLf + vDateAndOpUser
 
-        Dim vBuf As String = ""
-        Dim index As Integer = 0
         Dim sTitle As String = sServiceName & " Service "
 
         Dim SessionID As Integer = 0
@@ -122,7 +117,6 @@ Module Module1
         End If
 
         Dim vMessOpt As UInt32 = 0
-        Dim vSession As Integer = SessionID
         Dim vhServer As IntPtr = IntPtr.Zero
         Dim vMesStyle As UInt32 = iconType
         Dim vMesBoolean As Boolean = False
@@ -141,7 +135,7 @@ Module Module1
             vMessageLength = sMessage.Length + 1
             ' The timeout is in seconds. With bWait True the call blocks until the user responds
             ' or the timeout ends.
-            vMesBoolean = WTSSendMessage(vhServer, vSession, sTitle, CUInt(vTitleLength), sMessage, CUInt(vMessageLength), vMessOpt Or vMesStyle, timer, pResp, True)
+            vMesBoolean = WTSSendMessage(vhServer, SessionID, sTitle, CUInt(vTitleLength), sMessage, CUInt(vMessageLength), vMessOpt Or vMesStyle, timeout, pResp, True)
             Dim iErr As Integer = Marshal.GetLastWin32Error
 
         Catch ex As Exception
@@ -149,7 +143,7 @@ Module Module1
 
     End Sub
 
-    Friend Function GetUserName(ByVal value As WTS_INFO_CLASS) As String
+    Friend Function GetSessionInformation(ByVal value As WTS_INFO_CLASS) As String
 
         ' This always reads the active console session, whatever session Main sends to.
         Dim vsession As Integer = WTSGetActiveConsoleSessionId()
